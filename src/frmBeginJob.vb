@@ -112,14 +112,14 @@ Partial Friend Class frmBeginJob
         Dim cmd As SqlClient.SqlCommand = Nothing
         Dim reader As SqlClient.SqlDataReader = Nothing
         Try
-            conn = New SqlClient.SqlConnection(My.Settings.ConnectionString)
+            conn = New SqlClient.SqlConnection(Settings.ConnectionString)
             conn.Open()
             Dim Riaperta As Boolean
             Dim CausaleFdL As String = ""
             ' A missing parameter falls back to -1. The value becomes the text "-1" and is then
             ' compared as text with CausaleFdL.
-            Dim CausaleRiaperturaFase As String = CStr(Parameters.GetINTParameterValue(My.Settings.ParametersGroupName, "RIAP_CAU", -1))
-            Dim CausaleChiusuraFase As String = CStr(Parameters.GetINTParameterValue(My.Settings.ParametersGroupName, "CHIUSURA_CAU", -1))
+            Dim CausaleRiaperturaFase As String = CStr(Parameters.GetINTParameterValue(Settings.ParametersGroupName, "RIAP_CAU", -1))
+            Dim CausaleChiusuraFase As String = CStr(Parameters.GetINTParameterValue(Settings.ParametersGroupName, "CHIUSURA_CAU", -1))
 
             ' This finds the most recent reopen or close event for this ticket, ignoring rows with
             ' STATO 4. Only the newest row by PROGRESSIVO decides.
@@ -183,8 +183,8 @@ Partial Friend Class frmBeginJob
                     cmd = New SqlClient.SqlCommand("INSERT INTO TDA_FEEDBACK (PROGRESSIVO,TIPO,CAUSALE,CAUSALEOPER,STATO,UTENTEMODIFICA,DATAMODIFICA) " & _
                                                        "VALUES(@Progressivo,@Tipo,@Causale,@CausaleOper,@Stato,@UtenteModifica,@DataModifica)", conn)
                     cmd.Parameters.Add("Progressivo", SqlDbType.Decimal, 10, "PROGRESSIVO").Value = ProgressivoRiap
-                    cmd.Parameters.Add("Tipo", SqlDbType.Decimal, 5, "TIPO").Value = GetINTParameterValue(My.Settings.ParametersGroupName, "ILAV_TIPO", -1)
-                    cmd.Parameters.Add("Causale", SqlDbType.Decimal, 5, "CAUSALE").Value = GetINTParameterValue(My.Settings.ParametersGroupName, "RIAP_CAU", -1)
+                    cmd.Parameters.Add("Tipo", SqlDbType.Decimal, 5, "TIPO").Value = GetINTParameterValue(Settings.ParametersGroupName, "ILAV_TIPO", -1)
+                    cmd.Parameters.Add("Causale", SqlDbType.Decimal, 5, "CAUSALE").Value = GetINTParameterValue(Settings.ParametersGroupName, "RIAP_CAU", -1)
                     cmd.Parameters.Add("CausaleOper", SqlDbType.Decimal, 5, "CAUSALEOPER").Value = 0
                     cmd.Parameters.Add("Stato", SqlDbType.SmallInt, 2, "STATO").Value = 1
                     cmd.Parameters.Add("UtenteModifica", SqlDbType.VarChar, 25, "UTENTEMDOFICA").Value = "RilevazioneDatiFabbrica"
@@ -198,7 +198,7 @@ Partial Friend Class frmBeginJob
                     cmd.Parameters.Add("Dipendente", SqlDbType.VarChar, 5, "DIPENDENTE").Value = GenericCache.CurrentOperator.Code
                     cmd.Parameters.Add("AnnoBolla", SqlDbType.SmallInt, 2, "ANNOBOLLA").Value = _bollaGenerica.AnnoBolla
                     cmd.Parameters.Add("NumeroBolla", SqlDbType.Int, 4, "NUMEROBOLLA").Value = _bollaGenerica.NumeroBolla
-                    cmd.Parameters.Add("Giustificativo", SqlDbType.Decimal, 5, "GIUSTIFICATIVO").Value = GetINTParameterValue(My.Settings.ParametersGroupName, "ILAV_GIU", -1)
+                    cmd.Parameters.Add("Giustificativo", SqlDbType.Decimal, 5, "GIUSTIFICATIVO").Value = GetINTParameterValue(Settings.ParametersGroupName, "ILAV_GIU", -1)
                     ' NuovoStatoFase is written only on reopen rows. The start-of-work detail rows
                     ' below leave it out.
                     cmd.Parameters.Add("NuovoStatoFase", SqlDbType.SmallInt, 2, "NUOVOSTATOFASE").Value = 1
@@ -231,8 +231,8 @@ Partial Friend Class frmBeginJob
                 cmd = New SqlClient.SqlCommand("INSERT INTO TDA_FEEDBACK (PROGRESSIVO,TIPO,CAUSALE,CAUSALEOPER,STATO,UTENTEMODIFICA,DATAMODIFICA) " & _
                                                    "VALUES(@Progressivo,@Tipo,@Causale,@CausaleOper,@Stato,@UtenteModifica,@DataModifica)", conn)
                 cmd.Parameters.Add("Progressivo", SqlDbType.Decimal, 10, "PROGRESSIVO").Value = ProgressivoInizioLav
-                cmd.Parameters.Add("Tipo", SqlDbType.Decimal, 5, "TIPO").Value = GetINTParameterValue(My.Settings.ParametersGroupName, "ILAV_TIPO", -1)
-                cmd.Parameters.Add("Causale", SqlDbType.Decimal, 5, "CAUSALE").Value = GetINTParameterValue(My.Settings.ParametersGroupName, "ILAV_CAU", -1)
+                cmd.Parameters.Add("Tipo", SqlDbType.Decimal, 5, "TIPO").Value = GetINTParameterValue(Settings.ParametersGroupName, "ILAV_TIPO", -1)
+                cmd.Parameters.Add("Causale", SqlDbType.Decimal, 5, "CAUSALE").Value = GetINTParameterValue(Settings.ParametersGroupName, "ILAV_CAU", -1)
                 cmd.Parameters.Add("CausaleOper", SqlDbType.Decimal, 5, "CAUSALEOPER").Value = 0
                 cmd.Parameters.Add("Stato", SqlDbType.SmallInt, 2, "STATO").Value = 1
                 cmd.Parameters.Add("UtenteModifica", SqlDbType.VarChar, 25, "UTENTEMDOFICA").Value = "RilevazioneDatiFabbrica"
@@ -245,7 +245,7 @@ Partial Friend Class frmBeginJob
                 cmd.Parameters.Add("Dipendente", SqlDbType.VarChar, 5, "DIPENDENTE").Value = GenericCache.CurrentOperator.Code
                 cmd.Parameters.Add("AnnoBolla", SqlDbType.SmallInt, 2, "ANNOBOLLA").Value = _bollaGenerica.AnnoBolla
                 cmd.Parameters.Add("NumeroBolla", SqlDbType.Int, 4, "NUMEROBOLLA").Value = _bollaGenerica.NumeroBolla
-                cmd.Parameters.Add("Giustificativo", SqlDbType.Decimal, 5, "GIUSTIFICATIVO").Value = GetINTParameterValue(My.Settings.ParametersGroupName, "ILAV_GIU", -1)
+                cmd.Parameters.Add("Giustificativo", SqlDbType.Decimal, 5, "GIUSTIFICATIVO").Value = GetINTParameterValue(Settings.ParametersGroupName, "ILAV_GIU", -1)
                 cmd.Parameters.Add("UtenteModifica", SqlDbType.VarChar, 25, "UTENTEMODIFICA").Value = "RilevazioneDatiFabbrica"
                 cmd.Parameters.Add("DataModifica", SqlDbType.DateTime, 8, "DATAMODIFICA").Value = _dateTime
                 cmd.ExecuteNonQuery()
@@ -323,7 +323,7 @@ Partial Friend Class frmBeginJob
                 anno = Convert.ToInt16(codiceBolla.Substring(0, 4))
                 nr = Convert.ToInt32(codiceBolla.Substring(4))
 
-                conn = New SqlClient.SqlConnection(My.Settings.ConnectionString)
+                conn = New SqlClient.SqlConnection(Settings.ConnectionString)
                 conn.Open()
 
                 Dim query As String = "SELECT * FROM GARROTIX_VISTABOLLELAVORAZIONE WHERE ANNOBOLLA=@ANNOBOLLA AND NUMEROBOLLA=@NUMEROBOLLA"

@@ -153,6 +153,8 @@ Friend Class Session
         Dim database As String = Encoding.Unicode.GetString(payload, BitConverter.ToUInt16(payload, 68), BitConverter.ToUInt16(payload, 70) * 2)
         Dim builder As New NpgsqlConnectionStringBuilder(_postgres)
         If database <> "" Then builder.Database = database
+        ' One PostgreSQL connection a session, opened anew: SqlClient keeps the pool.
+        builder.Pooling = False
         _db = New NpgsqlConnection(builder.ConnectionString)
         _db.Open()
         If requested >= 512 Then _packetSize = requested

@@ -12,6 +12,7 @@ user=$(id -un)
 as_postgres() { if [ "$(id -u)" = 0 ]; then runuser -u postgres -- "$@"; else sudo -u postgres "$@"; fi; }
 
 version=$(ls /usr/lib/postgresql | sort -n | tail -n 1)
+pg_lsclusters -h | grep -q . || as_postgres pg_createcluster "$version" main
 pg_lsclusters -h | grep -q online || as_postgres pg_ctlcluster "$version" main start
 as_postgres psql -tAc "SELECT 1 FROM pg_roles WHERE rolname='$user'" | grep -q 1 || as_postgres createuser -s "$user"
 [ "$3" = --fresh ] && dropdb --if-exists --force -h /var/run/postgresql "$db"

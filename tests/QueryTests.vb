@@ -29,10 +29,7 @@ Public Class QueryTests
     Sub F10_lists_the_registrations_of_a_slip_with_their_operators()
         Shop.Begin()
         Dim main As MainForm = Shop.SignIn("1001")
-        Shop.Press(main, Keys.F8)
-        Dim closing As frmChiusuraFase = Shop.Shown(Of frmChiusuraFase)()
-        Shop.Enter(closing, closing.txtBill, "202600124")
-        Shop.Press(closing, Keys.F10)
+        Shop.ClosePhase(main, "202600124")
         Shop.Answer(Of frmRiapJob)(Keys.F10)
         Shop.StartWork(main, "202600124")
 

@@ -47,10 +47,18 @@ Friend Module Shop
 
     ''' <summary>F6, the slip scanned, F10: the operator starts work on it.</summary>
     Friend Sub StartWork(main As MainForm, slip As String)
-        Shop.Press(main, Keys.F6)
+        Press(main, Keys.F6)
         Dim begin As frmBeginJob = Shown(Of frmBeginJob)()
         Enter(begin, begin.txtBill, slip)
         Press(begin, Keys.F10)
+    End Sub
+
+    ''' <summary>F8, the slip scanned, F10: the operator closes its phase.</summary>
+    Friend Sub ClosePhase(main As MainForm, slip As String)
+        Press(main, Keys.F8)
+        Dim closing As frmChiusuraFase = Shown(Of frmChiusuraFase)()
+        Enter(closing, closing.txtBill, slip)
+        Press(closing, Keys.F10)
     End Sub
 
     ''' <summary>A key pressed on a screen, which sees it first through KeyPreview.</summary>

@@ -46,10 +46,7 @@ Public Class StartWorkTests
     Sub A_closed_phase_is_reopened_with_APRI_before_the_start()
         Shop.Begin()
         Dim main As MainForm = Shop.SignIn("1001")
-        Shop.Press(main, Keys.F8)
-        Dim closing As frmChiusuraFase = Shop.Shown(Of frmChiusuraFase)()
-        Shop.Enter(closing, closing.txtBill, "202600124")
-        Shop.Press(closing, Keys.F10)
+        Shop.ClosePhase(main, "202600124")
 
         Dim closedBy As String = Nothing
         Dim closedOn As String = Nothing

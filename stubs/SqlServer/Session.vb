@@ -292,7 +292,6 @@ Friend Class Session
             Next
             Using reader As NpgsqlDataReader = command.ExecuteReader()
                 Dim hasRow As Boolean = reader.FieldCount > 0 AndAlso reader.Read()
-                Dim outputs As New List(Of Action)
                 _out.Byte(&H79)
                 _out.Int(0)
                 For n As Integer = 0 To parameters.Count - 1

@@ -205,9 +205,7 @@ Friend Class Session
     ''' </summary>
     Private Sub Execute(sql As String, parameters As List(Of RpcParameter), ending As Integer)
         Using command As New NpgsqlCommand(TSql.Translate(sql, parameters.Select(Function(p) p.Name).ToList()), _db, _transaction)
-            For Each p As RpcParameter In parameters
-                command.Parameters.Add(New NpgsqlParameter With {.NpgsqlDbType = NpgsqlDbType.Unknown, .Value = TdsType.AsText(p.Value)})
-            Next
+            Bind(command, parameters)
             Using reader As NpgsqlDataReader = command.ExecuteReader()
                 Dim more As Boolean
                 Do
@@ -227,6 +225,13 @@ Friend Class Session
                 Loop While more
             End Using
         End Using
+    End Sub
+
+    ''' <summary>The parameters as text of unknown type: PostgreSQL types each by its place.</summary>
+    Private Shared Sub Bind(command As NpgsqlCommand, parameters As List(Of RpcParameter))
+        For Each p As RpcParameter In parameters
+            command.Parameters.Add(New NpgsqlParameter With {.NpgsqlDbType = NpgsqlDbType.Unknown, .Value = TdsType.AsText(p.Value)})
+        Next
     End Sub
 
     Private Sub WriteResult(columns As IList(Of Schema.NpgsqlDbColumn), rows As List(Of Object()))
@@ -287,9 +292,7 @@ Friend Class Session
             arguments.Add(parameters(n).Name & " => $" & (n + 1))
         Next
         Using command As New NpgsqlCommand("CALL " & procedure & "(" & String.Join(", ", arguments) & ")", _db, _transaction)
-            For Each p As RpcParameter In parameters
-                command.Parameters.Add(New NpgsqlParameter With {.NpgsqlDbType = NpgsqlDbType.Unknown, .Value = TdsType.AsText(p.Value)})
-            Next
+            Bind(command, parameters)
             Using reader As NpgsqlDataReader = command.ExecuteReader()
                 Dim hasRow As Boolean = reader.FieldCount > 0 AndAlso reader.Read()
                 _out.Byte(&H79)

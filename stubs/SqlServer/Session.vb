@@ -274,7 +274,9 @@ Friend Class Session
         While r.BaseStream.Position < r.BaseStream.Length
             Dim p As New RpcParameter()
             p.Name = New String(r.ReadChars(r.ReadByte())).TrimStart("@"c)
-            p.Output = (r.ReadByte() And 1) <> 0
+            Dim status As Integer = r.ReadByte()
+            p.Output = (status And 1) <> 0
+            p.Missing = (status And 2) <> 0
             p.Type = TdsType.Read(r)
             p.Value = p.Type.ReadValue(r)
             parameters.Add(p)
@@ -282,6 +284,9 @@ Friend Class Session
 
         If procedure Is Nothing Then
             If procedureId <> SP_EXECUTESQL Then Throw New NotSupportedException("system procedure " & procedureId & " is not served")
+            ' A parameter that SqlClient sends with no value (Value Nothing), as SQL Server refuses it.
+            Dim missing As RpcParameter = parameters.Skip(2).FirstOrDefault(Function(p) p.Missing)
+            If missing IsNot Nothing Then Throw New InvalidOperationException("The parameterized query '(" & CStr(parameters(1).Value) & ")" & CStr(parameters(0).Value) & "' expects the parameter '@" & missing.Name & "', which was not supplied.")
             Execute(CStr(parameters(0).Value), parameters.Skip(2).ToList(), DONEINPROC)
             ReturnStatus()
             Return
@@ -368,6 +373,7 @@ Friend Class Session
     Private Class RpcParameter
         Friend Name As String
         Friend Output As Boolean
+        Friend Missing As Boolean
         Friend Type As TdsType
         Friend Value As Object
     End Class

@@ -78,9 +78,9 @@ Friend Module Globali
 
     ''' <summary>
     ''' Looks for an employee whose latest feedback on this slip has CAUSALE 1, and returns that
-    ''' employee's name and the date of their latest timed feedback. When there is none, both
-    ''' outputs are empty strings, and ValidaChiusuraFase reads an empty operator as "nothing in
-    ''' progress".
+    ''' employee's name and the date of their latest timed feedback ("non disponibile" when they
+    ''' have none). When there is no such employee, both outputs are empty strings, and
+    ''' ValidaChiusuraFase reads an empty operator as "nothing in progress".
     ''' </summary>
     Public Sub LeggiDatiInizioFase(ByVal annoBolla As Integer, ByVal numeroBolla As Integer, ByRef operatore As String, ByRef dataInizio As String)
         Dim cnt As SqlConnection = Nothing
@@ -115,9 +115,14 @@ Friend Module Globali
 
         If dr.Read() Then
             operatore = dr.Item("DESDIPENDENTE")
-            dt = dr.Item("DATAINIZIO")
-            ' Uses the current culture's short date and short time, joined by one space.
-            dataInizio = FormatDateTime(dt, DateFormat.ShortDate) & " " & FormatDateTime(dt, DateFormat.ShortTime)
+            ' A start with no TDA_DETTFEEDBACK_TEMPI row has no date.
+            If IsDBNull(dr.Item("DATAINIZIO")) Then
+                dataInizio = "non disponibile"
+            Else
+                dt = dr.Item("DATAINIZIO")
+                ' Uses the current culture's short date and short time, joined by one space.
+                dataInizio = FormatDateTime(dt, DateFormat.ShortDate) & " " & FormatDateTime(dt, DateFormat.ShortTime)
+            End If
         Else
             operatore = ""
             dataInizio = ""

@@ -8,8 +8,7 @@ Partial Friend Class frmChiusuraFase
 #Region " Data members "
 
     ''' <summary>
-    ''' Assigned only by SetBollaCorrente, when the view returns a row for the ticket. OnOK writes
-    ''' its year and number, not _annoBolla/_numeroBolla.
+    ''' Assigned only by SetBollaCorrente, when the view returns a row for the ticket.
     ''' </summary>
     Private _bollaGenerica As BollaGenerica
 
@@ -23,7 +22,7 @@ Partial Friend Class frmChiusuraFase
 
     ''' <summary>
     ''' Set by ValidateData only after the ticket passes ValidaChiusuraFase. OnOK validates these
-    ''' again before writing.
+    ''' again and writes them.
     ''' </summary>
     Private _annoBolla As Integer
     Private _numeroBolla As Integer
@@ -159,6 +158,7 @@ Partial Friend Class frmChiusuraFase
 
         Dim cn As SqlConnection = Nothing
         Dim cmd As SqlCommand = Nothing
+        Dim tx As SqlTransaction = Nothing
 
         Try
 
@@ -170,6 +170,8 @@ Partial Friend Class frmChiusuraFase
             ' One progressive on the open connection keys the header and links both detail rows
             ' through RIFPROGRESSIVO.
             Dim iProgressivo As Integer = Helpers.NewProgID(cn, "TDA_FEEDBACK")
+            ' The three inserts are written together or not at all.
+            tx = cn.BeginTransaction()
             cmd = New SqlCommand("INSERT INTO " & _
                                         "TDA_FEEDBACK " & _
                                     "(" & _
@@ -191,7 +193,7 @@ Partial Friend Class frmChiusuraFase
                                         "@UtenteModifica," & _
                                         "@DataModifica" & _
                                     ")", _
-                                    cn)
+                                    cn, tx)
             ' Size and source column matter only to a data adapter. ExecuteNonQuery uses the name,
             ' type and Value.
             cmd.Parameters.Add("Progressivo", SqlDbType.Decimal, 10, "PROGRESSIVO").Value = iProgressivo
@@ -226,13 +228,12 @@ Partial Friend Class frmChiusuraFase
                                         "@UtenteModifica," & _
                                         "@DataModifica" & _
                                     ")", _
-                                    cn)
+                                    cn, tx)
             cmd.Parameters.Add("RifProgressivo", SqlDbType.Decimal, 10, "RIFPROGRESSIVO").Value = iProgressivo
             cmd.Parameters.Add("Dipendente", SqlDbType.VarChar, 5, "DIPENDENTE").Value = GenericCache.CurrentOperator.Code
-            ' Taken from _bollaGenerica, which is filled only when CaricaDatiBolla found the
-            ' ticket.
-            cmd.Parameters.Add("AnnoBolla", SqlDbType.SmallInt, 2, "ANNOBOLLA").Value = _bollaGenerica.AnnoBolla
-            cmd.Parameters.Add("NumeroBolla", SqlDbType.Int, 4, "NUMEROBOLLA").Value = _bollaGenerica.NumeroBolla
+            ' The ticket that ValidaChiusuraFase has just accepted.
+            cmd.Parameters.Add("AnnoBolla", SqlDbType.SmallInt, 2, "ANNOBOLLA").Value = _annoBolla
+            cmd.Parameters.Add("NumeroBolla", SqlDbType.Int, 4, "NUMEROBOLLA").Value = _numeroBolla
             cmd.Parameters.Add("Giustificativo", SqlDbType.Decimal, 5, "GIUSTIFICATIVO").Value = Parameters.GetINTParameterValue(Settings.ParametersGroupName, "ILAV_GIU", -1)
             cmd.Parameters.Add("NuovoStatoFase", SqlDbType.SmallInt, 2, "NUOVOSTATOFASE").Value = 3
             cmd.Parameters.Add("UtenteModifica", SqlDbType.VarChar, 25, "UTENTEMODIFICA").Value = "RilevazioneDatiFabbrica"
@@ -263,7 +264,7 @@ Partial Friend Class frmChiusuraFase
                                         "@UtenteModifica," & _
                                         "@DataModifica" & _
                                     ")", _
-                                    cn)
+                                    cn, tx)
             cmd.Parameters.Add("RifProgressivo", SqlDbType.Decimal, 10, "RIFPROGRESSIVO").Value = iProgressivo
             cmd.Parameters.Add("IdRiga", SqlDbType.Int, 4, "IDRIGA").Value = 1
             cmd.Parameters.Add("DataRilevamento", SqlDbType.DateTime, 8, "DATARILEVAMENTO").Value = Me._dateTime
@@ -273,10 +274,13 @@ Partial Friend Class frmChiusuraFase
             cmd.Parameters.Add("UtenteModifica", SqlDbType.VarChar, 25, "UtenteModifica").Value = "RilevazioneDatiFabbrica"
             cmd.Parameters.Add("DataModifica", SqlDbType.DateTime, 8, "DataModifica").Value = Me._dateTime
             cmd.ExecuteNonQuery()
+            tx.Commit()
 
         Catch ex As Exception
 
-            ' The form stays open with the error. Finally still runs before Exit Sub.
+            ' Nothing of the feedback stays. The form stays open with the error. Finally still
+            ' runs before Exit Sub.
+            If tx IsNot Nothing Then tx.Rollback()
             Me.lblMessages.Text = "ERRORE NEL SALVATAGGIO: " & ex.Message()
 
             Exit Sub
@@ -304,7 +308,7 @@ Partial Friend Class frmChiusuraFase
         ' The ticket is shown as year.number, for example 1234.567.
         frmMain.FormShow(String.Format("REGISTRATA CHIUSURA FASE PER BOLLA [{0}] " & _
                                         "ALLE ORE {1} DEL {2} DALL'OPERATORE '{3}'", _
-                                        Me._bollaGenerica.AnnoBolla & "." & Me._bollaGenerica.NumeroBolla, _
+                                        Me._annoBolla & "." & Me._numeroBolla, _
                                         Me._dateTime.ToShortTimeString(), _
                                         Me._dateTime.ToShortDateString(), _
                                         GenericCache.CurrentOperator.Description))

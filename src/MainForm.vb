@@ -295,8 +295,9 @@ Friend Class MainForm
         If Me.ActiveControl IsNot txtOperatorBadge Then
             If e.KeyChar <> ControlChars.Tab Then
                 txtOperatorBadge.Text = CStr(e.KeyChar)
-                txtOperatorBadge.Select(txtOperatorBadge.Text.Length, 0)
+                ' Focusing selects all the text (txt_GotFocus), so the caret is set afterwards.
                 txtOperatorBadge.Select()
+                txtOperatorBadge.Select(txtOperatorBadge.Text.Length, 0)
             End If
         End If
     End Sub
@@ -334,11 +335,11 @@ Friend Class MainForm
         Dim frm As frmBeginJob
         If _timeout IsNot Nothing Then _timeout.ResetTimeout()
         Try
-            ' The timer stays stopped while another screen is open, so the operator is not logged
-            ' out from behind it.
-            If _timeout IsNot Nothing Then _timeout.Stop()
             result = Globali.ValidaInizioLavoro()
             If result = "" Then
+                ' The timer stays stopped while another screen is open, so the operator is not
+                ' logged out from behind it. A refusal leaves it running.
+                If _timeout IsNot Nothing Then _timeout.Stop()
                 frm = New frmBeginJob()
                 Helpers.CopyFormPosition(Me, frm)
                 FormHide()

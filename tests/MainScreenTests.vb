@@ -16,6 +16,16 @@ Public Class MainScreenTests
         Assert.Equal(Color.LightGreen, main.lblOperatorDescription.BackColor)
         Assert.All(Unlocked(main), Sub(enabled) Assert.True(enabled))
         Assert.Equal("1", GenericCache.CurrentOperator.Code)
+
+        ' A badge typed while a button has the focus goes whole into the badge box: each
+        ' character as WM_CHAR to the control that has the focus.
+        main.ActiveControl = main.btnStartJob
+        For Each c As Char In "1002"
+            Dim focused As Control = main.ActiveControl
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(focused, New Object() {Message.Create(focused.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
+        Shop.Press(main, Keys.Return)
+        Assert.Equal("[1002] LUCA BIANCHI", main.lblOperatorDescription.Text)
     End Sub
 
     <Fact>
@@ -41,6 +51,10 @@ Public Class MainScreenTests
         Dim main As MainForm = Shop.SignIn("1001")
         ' The timer that TIMER_OP set up, as its tick reaches it.
         Dim timeout As Object = GetType(MainForm).GetProperty("_timeout", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main)
+        ' A start of work that is refused leaves the timer running.
+        Shop.StartWork(main, "202600123")
+        Shop.Press(main, Keys.F6)
+        Assert.True(CType(timeout.GetType().GetField("_timer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(timeout), Timer).Enabled)
         timeout.GetType().GetMethod("Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(timeout, New Object() {Nothing, EventArgs.Empty})
         Assert.Null(GenericCache.CurrentOperator)
         Assert.Equal("", main.lblOperatorDescription.Text)

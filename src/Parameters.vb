@@ -4,8 +4,7 @@ Imports System.Data.SqlClient
 Friend Class Parameters
     ''' <summary>
     ''' Group names are matched case-sensitively, but codes within a group ignore case. The
-    ''' dictionary is shared and is never cleared before a load, so groups from earlier calls
-    ''' remain.
+    ''' dictionary is shared and each load replaces what an earlier one read.
     ''' </summary>
     Private Shared _parameterGroups As New Dictionary(Of String, Dictionary(Of String, Parameters.Parameter))
 
@@ -53,6 +52,9 @@ Friend Class Parameters
             ' CloseConnection closes the connection with the reader. The Finally block disposes
             ' the connection in any case.
             sqlDataReader = sqlCommand.ExecuteReader(CommandBehavior.CloseConnection)
+
+            ' A new load replaces the groups of an earlier one.
+            _parameterGroups.Clear()
 
             While sqlDataReader.Read
                 parameterGroupName = CType(sqlDataReader.Item("PAR_MODULO"), String)

@@ -42,8 +42,9 @@ Partial Friend Class frmBeginJob
             Me.lblInitialDate.Text = _dateTime.Date.ToString("d MMMM yyyy")
             Me.lblInitialTime.Text = _dateTime.ToShortTimeString
 
-            ' Focus goes to the ticket field so the next scan lands there.
-            Me.txtBill.Focus()
+            ' The ticket field becomes the active control, which gets the focus when the form is
+            ' shown, so the next scan lands there.
+            Me.ActiveControl = Me.txtBill
         End If
 
         Me.Visible = True
@@ -111,6 +112,7 @@ Partial Friend Class frmBeginJob
         Dim conn As SqlClient.SqlConnection = Nothing
         Dim cmd As SqlClient.SqlCommand = Nothing
         Dim reader As SqlClient.SqlDataReader = Nothing
+        Dim tx As SqlTransaction = Nothing
         Try
             conn = New SqlClient.SqlConnection(Settings.ConnectionString)
             conn.Open()
@@ -169,6 +171,7 @@ Partial Friend Class frmBeginJob
             If Riaperta Then
                 Dim frm As New frmRiapJob(_bollaGenerica.AnnoBolla, _bollaGenerica.NumeroBolla)
                 frm.ShowDialog()
+                frm.Dispose()
                 ' If the reopen is not confirmed, no start-of-work rows are written either.
                 insertFeedback = RiapriFase
                 If RiapriFase Then
@@ -178,10 +181,11 @@ Partial Friend Class frmBeginJob
                     Dim ProgressivoRiap As Integer = NewProgID(conn, "TDA_FEEDBACK")
 
                     ' Each feedback is a header row in TDA_FEEDBACK plus detail rows linked
-                    ' through RIFPROGRESSIVO. Every insert stands alone, so an exception midway
-                    ' keeps the rows already written.
+                    ' through RIFPROGRESSIVO, written in one transaction, so an exception midway
+                    ' keeps none of them.
+                    tx = conn.BeginTransaction()
                     cmd = New SqlClient.SqlCommand("INSERT INTO TDA_FEEDBACK (PROGRESSIVO,TIPO,CAUSALE,CAUSALEOPER,STATO,UTENTEMODIFICA,DATAMODIFICA) " & _
-                                                       "VALUES(@Progressivo,@Tipo,@Causale,@CausaleOper,@Stato,@UtenteModifica,@DataModifica)", conn)
+                                                       "VALUES(@Progressivo,@Tipo,@Causale,@CausaleOper,@Stato,@UtenteModifica,@DataModifica)", conn, tx)
                     cmd.Parameters.Add("Progressivo", SqlDbType.Decimal, 10, "PROGRESSIVO").Value = ProgressivoRiap
                     cmd.Parameters.Add("Tipo", SqlDbType.Decimal, 5, "TIPO").Value = GetINTParameterValue(Settings.ParametersGroupName, "ILAV_TIPO", -1)
                     cmd.Parameters.Add("Causale", SqlDbType.Decimal, 5, "CAUSALE").Value = GetINTParameterValue(Settings.ParametersGroupName, "RIAP_CAU", -1)
@@ -193,7 +197,7 @@ Partial Friend Class frmBeginJob
                     cmd.Dispose()
 
 
-                    cmd = New SqlClient.SqlCommand("INSERT INTO TDA_DETTFEEDBACK_CONSUNTIVO (RIFPROGRESSIVO,DIPENDENTE,ANNOBOLLA,NUMEROBOLLA,GIUSTIFICATIVO,NUOVOSTATOFASE,UTENTEMODIFICA,DATAMODIFICA) VALUES (@RifProgressivo,@Dipendente,@AnnoBolla,@NumeroBolla,@Giustificativo,@NuovoStatoFase,@UtenteModifica,@DataModifica)", conn)
+                    cmd = New SqlClient.SqlCommand("INSERT INTO TDA_DETTFEEDBACK_CONSUNTIVO (RIFPROGRESSIVO,DIPENDENTE,ANNOBOLLA,NUMEROBOLLA,GIUSTIFICATIVO,NUOVOSTATOFASE,UTENTEMODIFICA,DATAMODIFICA) VALUES (@RifProgressivo,@Dipendente,@AnnoBolla,@NumeroBolla,@Giustificativo,@NuovoStatoFase,@UtenteModifica,@DataModifica)", conn, tx)
                     cmd.Parameters.Add("RifProgressivo", SqlDbType.Decimal, 10, "RIFPROGRESSIVO").Value = ProgressivoRiap
                     cmd.Parameters.Add("Dipendente", SqlDbType.VarChar, 5, "DIPENDENTE").Value = GenericCache.CurrentOperator.Code
                     cmd.Parameters.Add("AnnoBolla", SqlDbType.SmallInt, 2, "ANNOBOLLA").Value = _bollaGenerica.AnnoBolla
@@ -208,7 +212,7 @@ Partial Friend Class frmBeginJob
                     cmd.Dispose()
 
                     cmd = New SqlClient.SqlCommand("INSERT INTO TDA_DETTFEEDBACK_TEMPI (RIFPROGRESSIVO,IDRIGA,DATARILEVAMENTO,ORARILEVAMENTO,STATO,NUOVOSTATOFASE,UTENTEMODIFICA,DATAMODIFICA) " & _
-                                                       "VALUES (@RifProgressivo,@IdRiga,@DataRilevamento,@OraRilevamento,@Stato,@NuovoStatoFase,@UtenteModifica,@DataModifica)", conn)
+                                                       "VALUES (@RifProgressivo,@IdRiga,@DataRilevamento,@OraRilevamento,@Stato,@NuovoStatoFase,@UtenteModifica,@DataModifica)", conn, tx)
                     cmd.Parameters.Add("RifProgressivo", SqlDbType.Decimal, 10, "RIFPROGRESSIVO").Value = ProgressivoRiap
                     ' Each feedback gets exactly one time row, with IdRiga 1.
                     cmd.Parameters.Add("IdRiga", SqlDbType.Int, 4, "IDRIGA").Value = 1
@@ -220,6 +224,8 @@ Partial Friend Class frmBeginJob
                     cmd.Parameters.Add("DataModifica", SqlDbType.DateTime, 8, "DataModifica").Value = _dateTime
                     cmd.ExecuteNonQuery()
                     cmd.Dispose()
+                    tx.Commit()
+                    tx = Nothing
 
                 End If
             End If
@@ -227,9 +233,10 @@ Partial Friend Class frmBeginJob
                 ' Requested after any reopen rows, so the start-of-work PROGRESSIVO is allocated
                 ' later than the reopen's.
                 Dim ProgressivoInizioLav As Integer = NewProgID(conn, "TDA_FEEDBACK")
+                tx = conn.BeginTransaction()
 
                 cmd = New SqlClient.SqlCommand("INSERT INTO TDA_FEEDBACK (PROGRESSIVO,TIPO,CAUSALE,CAUSALEOPER,STATO,UTENTEMODIFICA,DATAMODIFICA) " & _
-                                                   "VALUES(@Progressivo,@Tipo,@Causale,@CausaleOper,@Stato,@UtenteModifica,@DataModifica)", conn)
+                                                   "VALUES(@Progressivo,@Tipo,@Causale,@CausaleOper,@Stato,@UtenteModifica,@DataModifica)", conn, tx)
                 cmd.Parameters.Add("Progressivo", SqlDbType.Decimal, 10, "PROGRESSIVO").Value = ProgressivoInizioLav
                 cmd.Parameters.Add("Tipo", SqlDbType.Decimal, 5, "TIPO").Value = GetINTParameterValue(Settings.ParametersGroupName, "ILAV_TIPO", -1)
                 cmd.Parameters.Add("Causale", SqlDbType.Decimal, 5, "CAUSALE").Value = GetINTParameterValue(Settings.ParametersGroupName, "ILAV_CAU", -1)
@@ -240,7 +247,7 @@ Partial Friend Class frmBeginJob
                 cmd.ExecuteNonQuery()
 
                 cmd = New SqlClient.SqlCommand("INSERT INTO TDA_DETTFEEDBACK_CONSUNTIVO (RIFPROGRESSIVO,DIPENDENTE,ANNOBOLLA,NUMEROBOLLA,GIUSTIFICATIVO,UTENTEMODIFICA,DATAMODIFICA) " & _
-                                                   "VALUES(@RifProgressivo,@Dipendente,@AnnoBolla,@NumeroBolla,@Giustificativo,@UtenteModifica,@DataModifica)", conn)
+                                                   "VALUES(@RifProgressivo,@Dipendente,@AnnoBolla,@NumeroBolla,@Giustificativo,@UtenteModifica,@DataModifica)", conn, tx)
                 cmd.Parameters.Add("RifProgressivo", SqlDbType.Decimal, 10, "RIFPROGRESSIVO").Value = ProgressivoInizioLav
                 cmd.Parameters.Add("Dipendente", SqlDbType.VarChar, 5, "DIPENDENTE").Value = GenericCache.CurrentOperator.Code
                 cmd.Parameters.Add("AnnoBolla", SqlDbType.SmallInt, 2, "ANNOBOLLA").Value = _bollaGenerica.AnnoBolla
@@ -251,7 +258,7 @@ Partial Friend Class frmBeginJob
                 cmd.ExecuteNonQuery()
 
                 cmd = New SqlClient.SqlCommand("INSERT INTO TDA_DETTFEEDBACK_TEMPI (RIFPROGRESSIVO,IDRIGA,DATARILEVAMENTO,ORARILEVAMENTO,STATO,UTENTEMODIFICA,DATAMODIFICA) " & _
-                                                   "VALUES(@RifProgressivo,@IdRiga,@DataRilevamento,@OraRilevamento,@Stato,@UtenteModifica,@DataModifica)", conn)
+                                                   "VALUES(@RifProgressivo,@IdRiga,@DataRilevamento,@OraRilevamento,@Stato,@UtenteModifica,@DataModifica)", conn, tx)
                 cmd.Parameters.Add("RifProgressivo", SqlDbType.Decimal, 10, "RIFPROGRESSIVO").Value = ProgressivoInizioLav
                 cmd.Parameters.Add("IdRiga", SqlDbType.Int, 4, "IDRIGA").Value = 1
                 cmd.Parameters.Add("DataRilevamento", SqlDbType.DateTime, 8, "DATARILEVAMENTO").Value = _dateTime
@@ -260,6 +267,7 @@ Partial Friend Class frmBeginJob
                 cmd.Parameters.Add("UtenteModifica", SqlDbType.VarChar, 25, "UtenteModifica").Value = "RilevazioneDatiFabbrica"
                 cmd.Parameters.Add("DataModifica", SqlDbType.DateTime, 8, "DataModifica").Value = _dateTime
                 cmd.ExecuteNonQuery()
+                tx.Commit()
 
             Else
                 ' The reopen was declined. The form stays open with no message and the connection
@@ -268,8 +276,9 @@ Partial Friend Class frmBeginJob
                 Exit Sub
             End If
         Catch ex As Exception
-            ' On any error the form stays open with the message. The success path at the end is
-            ' skipped.
+            ' On any error the feedback being written is rolled back and the form stays open with
+            ' the message. The success path at the end is skipped.
+            If tx IsNot Nothing Then tx.Rollback()
             lblMessages.Text = "ERRORE NEL SALVATAGGIO: " & ex.Message
             Exit Sub
         Finally

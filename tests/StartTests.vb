@@ -25,6 +25,9 @@ Public Class StartTests
         Assert.Equal(120, Parameters.GetINTParameterValue("RACCOLTA", "TIMER_OP", 0))
         Assert.Equal(-1, Parameters.GetINTParameterValue("RACCOLTA", "NO_SUCH_CODE", -1))
         Assert.Equal(0, Parameters.ParametersCount("NO_SUCH_GROUP"))
+        ' Read again, the same rows replace the first reading.
+        Assert.True(Parameters.LoadParameters(Settings.ConnectionString))
+        Assert.Equal(9, Parameters.ParametersCount("RACCOLTA"))
     End Sub
 
     <Fact>
@@ -46,6 +49,17 @@ Public Class StartTests
         Dim begin As frmBeginJob = Shop.Shown(Of frmBeginJob)()
         Assert.StartsWith("ERRORE NEL SALVATAGGIO: duplicate key value violates unique constraint ""tda_feedback_pkey""", begin.lblMessages.Text)
         Assert.Empty(Shop.Registrations())
+
+        ' When the last insert, the time row, is refused, no part of the start stays.
+        Shop.Execute("DELETE FROM TDA_FEEDBACK")
+        Shop.Execute("ALTER TABLE TDA_DETTFEEDBACK_TEMPI ADD CONSTRAINT NO_TIME_ROWS CHECK (IDRIGA < 0)")
+        Try
+            Shop.Press(begin, Keys.F10)
+        Finally
+            Shop.Execute("ALTER TABLE TDA_DETTFEEDBACK_TEMPI DROP CONSTRAINT NO_TIME_ROWS")
+        End Try
+        Assert.StartsWith("ERRORE NEL SALVATAGGIO: ", begin.lblMessages.Text)
+        Assert.Empty(Shop.Rows("SELECT PROGRESSIVO FROM TDA_FEEDBACK"))
     End Sub
 
 End Class

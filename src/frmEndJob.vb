@@ -17,7 +17,7 @@ Friend Class frmEndJob
     Private _causaleOper As Integer
     Private _causaleMov As Integer = 0
     Private _noteObbligatorie As Boolean = False
-    Private _operazione As String
+    Private _operazione As String = String.Empty
 
 #Region " BASE FORM METHODS "
     Friend Overrides Sub FormShow(ByVal message As String)
@@ -113,13 +113,14 @@ ShowExit:
     End Sub
     ''' <summary>
     ''' The save order is: the shared checks, then the notes when the reason needs them, then three
-    ''' inserts linked by one progressive id. Each insert runs on its own, so an error in a later
-    ''' one leaves the earlier rows in place.
+    ''' inserts linked by one progressive id, in one transaction, so an error in a later one
+    ''' leaves no rows.
     ''' </summary>
     Private Sub OnOK()
 
         Dim cn As SqlConnection = Nothing
         Dim cmd As SqlCommand = Nothing
+        Dim tx As SqlTransaction = Nothing
         Dim conta As Integer = 0
         Dim esito As Integer = 0
 
@@ -153,10 +154,11 @@ ShowExit:
             Dim progressivo As Integer
             ' The same id is written as RIFPROGRESSIVO in both detail tables.
             progressivo = Helpers.NewProgID(cn, "TDA_FEEDBACK")
+            tx = cn.BeginTransaction()
             cmd = New SqlCommand( _
                 "INSERT INTO TDA_FEEDBACK " & _
                 "(PROGRESSIVO,TIPO,CAUSALE,STATO,CAUSALEOPER,CAUSALEMOV,NOTELAV,UTENTEMODIFICA,DATAMODIFICA) " & _
-                "VALUES(@Progressivo,@Tipo,@Causale,@Stato,@CausaleOper,@CausaleMov,@NoteLav,@UtenteModifica,@DataModifica)", cn)
+                "VALUES(@Progressivo,@Tipo,@Causale,@Stato,@CausaleOper,@CausaleMov,@NoteLav,@UtenteModifica,@DataModifica)", cn, tx)
 
             'parametri x tabella TDA_FEEDBACK
             cmd.Parameters.Add("Progressivo", SqlDbType.Decimal, 10, "PROGRESSIVO").Value = progressivo
@@ -177,7 +179,7 @@ ShowExit:
             cmd = New SqlCommand( _
                 "INSERT INTO TDA_DETTFEEDBACK_CONSUNTIVO " & _
                 "(RIFPROGRESSIVO,DIPENDENTE,ANNOBOLLA,NUMEROBOLLA,GIUSTIFICATIVO,UTENTEMODIFICA,DATAMODIFICA) " & _
-                "VALUES(@RifProgressivo,@Dipendente,@AnnoBolla,@NumeroBolla,@Giustificativo,@UtenteModifica,@DataModifica)", cn)
+                "VALUES(@RifProgressivo,@Dipendente,@AnnoBolla,@NumeroBolla,@Giustificativo,@UtenteModifica,@DataModifica)", cn, tx)
             'parametri x tabella TDA_DETTFEEDBACK_CONSUNTIVO
             cmd.Parameters.Add("RifProgressivo", SqlDbType.Decimal, 10, "RIFPROGRESSIVO").Value = progressivo
             cmd.Parameters.Add("Dipendente", SqlDbType.VarChar, 5, "DIPENDENTE").Value = GenericCache.CurrentOperator.Code
@@ -193,7 +195,7 @@ ShowExit:
             cmd = New SqlCommand( _
                 "INSERT INTO TDA_DETTFEEDBACK_TEMPI " & _
                 "(RIFPROGRESSIVO,IDRIGA,DATARILEVAMENTO,ORARILEVAMENTO,STATO,UTENTEMODIFICA,DATAMODIFICA) " & _
-                "VALUES(@RifProgressivo,@IdRiga,@DataRilevamento,@OraRilevamento,@Stato,@UtenteModifica,@DataModifica)", cn)
+                "VALUES(@RifProgressivo,@IdRiga,@DataRilevamento,@OraRilevamento,@Stato,@UtenteModifica,@DataModifica)", cn, tx)
 
             'paramteri x tabella TDA_DETTFEEDBACK_TEMPI
             cmd.Parameters.Add("RifProgressivo", SqlDbType.Decimal, 10, "RIFPROGRESSIVO").Value = progressivo
@@ -205,9 +207,12 @@ ShowExit:
             cmd.Parameters.Add("DataModifica", SqlDbType.DateTime, 8, "DataModifica").Value = _dateTime
 
             cmd.ExecuteNonQuery()
+            tx.Commit()
 
         Catch ex As Exception
-            ' On failure the form stays open with the error, and the main form is not shown.
+            ' On failure nothing of the feedback stays, the form stays open with the error, and
+            ' the main form is not shown.
+            If tx IsNot Nothing Then tx.Rollback()
             lblMessages.Text = "ERRORE NEL SALVATAGGIO: " & ex.Message
             Exit Sub
 
@@ -368,10 +373,11 @@ ShowExit:
         cn.Open()
 
         'Faccio il controllo sulla causale
-        If Not IsNumeric(Me.txtCausale.Text) Then
+        If Not Short.TryParse(Me.txtCausale.Text, Nothing) Then
             Me.lblMessages.Text = "CAUSALE NON VALIDA"
             Me.btnOK.Enabled = False
             Me.txtCausale.SelectAll()
+            cn.Close()
             Exit Sub
         Else
             Dim rstOperazFase As Boolean = True

@@ -25,13 +25,29 @@ Public Class FinishWorkTests
     End Sub
 
     <Fact>
+    Sub Work_on_a_slip_gone_from_the_view_still_ends()
+        Shop.Begin()
+        ' A start of work on slip 2026.999, which the view no longer lists.
+        Shop.Execute("INSERT INTO TDA_FEEDBACK (PROGRESSIVO, CAUSALE) VALUES (@p0, @p1)", 900, 1)
+        Shop.Execute("INSERT INTO TDA_DETTFEEDBACK_CONSUNTIVO (RIFPROGRESSIVO, DIPENDENTE, ANNOBOLLA, NUMEROBOLLA) VALUES (@p0, @p1, @p2, @p3)", 900, 1, 2026, 999)
+        Dim main As MainForm = Shop.SignIn("1001")
+        Shop.Press(main, Keys.F7)
+        Dim finish As frmEndJob = Shop.Shown(Of frmEndJob)()
+        Shop.Enter(finish, finish.txtCausale, "20")
+        Shop.Press(finish, Keys.F10)
+        Assert.Equal({"2 1 2026.999"}, Shop.Registrations())
+    End Sub
+
+    <Fact>
     Sub A_reason_that_is_not_a_number_is_unknown_or_not_allowed_is_refused()
         Shop.Begin()
         Dim main As MainForm = Shop.SignIn("1001")
         Shop.StartWork(main, "202600123")
         Shop.Press(main, Keys.F7)
         Dim finish As frmEndJob = Shop.Shown(Of frmEndJob)()
-        For Each refused As String() In {({"A1", "CAUSALE NON VALIDA"}), ({"99", "CAUSALE NON VALIDA"}), ({"20", "CAUSALE NON AMMESSA PER L'OPERAZIONE"})}
+        ' With a pool of one connection, a connection left open by a refusal stops the next one.
+        Settings.ConnectionString &= ";Max Pool Size=1;Connect Timeout=3"
+        For Each refused As String() In {({"A1", "CAUSALE NON VALIDA"}), ({"1.5", "CAUSALE NON VALIDA"}), ({"99", "CAUSALE NON VALIDA"}), ({"20", "CAUSALE NON AMMESSA PER L'OPERAZIONE"})}
             Shop.Enter(finish, finish.txtCausale, refused(0))
             Assert.Equal(refused(1), finish.lblMessages.Text)
             Assert.False(finish.btnOK.Enabled)

@@ -212,7 +212,8 @@ Friend Class Helpers
             Return SafeConvertFieldValue(cmd.Parameters("@PPROG").Value, -1)
 
         Catch ex As Exception
-            tx.Rollback()
+            ' tx is Nothing when BeginTransaction itself failed.
+            If tx IsNot Nothing Then tx.Rollback()
 
             ' After the rollback the error is rethrown with the same message and the original as
             ' inner exception.

@@ -113,8 +113,9 @@ Friend Class HotKeyManager
         Next
 
         ' The key name must match a Keys member exactly, including case. Otherwise GetField
-        ' returns Nothing and the next line throws.
+        ' returns Nothing and the key is rejected.
         Dim k As System.Reflection.FieldInfo = GetType(Keys).GetField(keyParts(keyParts.Length - 1))
+        If k Is Nothing Then Return 0
         Dim keyCode As Integer = Convert.ToInt32(k.GetValue(Nothing))
 
         Dim result As Integer = RegisterHotKey(_hwnd, _keyID, modifier, keyCode)

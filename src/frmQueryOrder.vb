@@ -163,6 +163,10 @@ Friend Class frmQueryOrder
             ' resetta il testata in ogni caso
             txtBill.Text = ""
             lblBolla.Text = ""
+            lblCommessa.Text = String.Empty
+            lblOperaz.Text = String.Empty
+            lblOrder.Text = String.Empty
+            dgv.Rows.Clear()
             If Not Globali.ValidaFormatoBolla(billCode) Then
 
                 lblMessages.Text = String.Format("IL CODICE BOLLA [{0}] NON E' DI FORMATO VALIDO", billCode)
@@ -227,6 +231,8 @@ Friend Class frmQueryOrder
 
                         ' imposta l'ordine corrente
                         SetCurrentOrder(b)
+                        ' Cleared before LoadGrid, which shows its own error here.
+                        lblMessages.Text = String.Empty
 
                         ' aggiorna le informazioni a video
                         If b Is Nothing Then
@@ -245,7 +251,6 @@ Friend Class frmQueryOrder
 
                         ' finale
                         rd.Close()
-                        lblMessages.Text = String.Empty
                         ' Leading zeros are lost here, so year 1234 and number 56 show as
                         ' "1234.56".
                         lblBolla.Text = annoBolla & "." & numBolla

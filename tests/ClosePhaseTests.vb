@@ -39,8 +39,7 @@ Public Class ClosePhaseTests
         Assert.Equal({"1 2 2026.123"}, Shop.Registrations())
 
         ' A start with no time row has no date to show.
-        Shop.Execute("INSERT INTO TDA_FEEDBACK (PROGRESSIVO, CAUSALE) VALUES (@p0, @p1)", 900, 1)
-        Shop.Execute("INSERT INTO TDA_DETTFEEDBACK_CONSUNTIVO (RIFPROGRESSIVO, DIPENDENTE, ANNOBOLLA, NUMEROBOLLA) VALUES (@p0, @p1, @p2, @p3)", 900, 1, 2026, 124)
+        Shop.StartWithoutTimeRow(2026, 124)
         Shop.Enter(closing, closing.txtBill, "202600124")
         Assert.Equal("ATTIVITA' IN CORSO PER LA FASE [2026.124], CHIUSURA NON CONSENTITA. Operatore: ROSSI MARIO Data: non disponibile", closing.lblMessages.Text)
     End Sub
@@ -50,12 +49,7 @@ Public Class ClosePhaseTests
         Shop.Begin()
         Dim main As MainForm = Shop.SignIn("1001")
         ' The database refuses the time row, the last of the three.
-        Shop.Execute("ALTER TABLE TDA_DETTFEEDBACK_TEMPI ADD CONSTRAINT NO_TIME_ROWS CHECK (IDRIGA < 0)")
-        Try
-            Shop.ClosePhase(main, "202600124")
-        Finally
-            Shop.Execute("ALTER TABLE TDA_DETTFEEDBACK_TEMPI DROP CONSTRAINT NO_TIME_ROWS")
-        End Try
+        Shop.RefusingTimeRows(Sub() Shop.ClosePhase(main, "202600124"))
         Assert.StartsWith("ERRORE NEL SALVATAGGIO: ", Shop.Shown(Of frmChiusuraFase)().lblMessages.Text)
         Assert.Empty(Shop.Rows("SELECT PROGRESSIVO FROM TDA_FEEDBACK"))
     End Sub

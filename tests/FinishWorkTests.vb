@@ -28,8 +28,7 @@ Public Class FinishWorkTests
     Sub Work_on_a_slip_gone_from_the_view_still_ends()
         Shop.Begin()
         ' A start of work on slip 2026.999, which the view no longer lists.
-        Shop.Execute("INSERT INTO TDA_FEEDBACK (PROGRESSIVO, CAUSALE) VALUES (@p0, @p1)", 900, 1)
-        Shop.Execute("INSERT INTO TDA_DETTFEEDBACK_CONSUNTIVO (RIFPROGRESSIVO, DIPENDENTE, ANNOBOLLA, NUMEROBOLLA) VALUES (@p0, @p1, @p2, @p3)", 900, 1, 2026, 999)
+        Shop.StartWithoutTimeRow(2026, 999)
         Dim main As MainForm = Shop.SignIn("1001")
         Shop.Press(main, Keys.F7)
         Dim finish As frmEndJob = Shop.Shown(Of frmEndJob)()

@@ -118,6 +118,25 @@ Friend Module Shop
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A start of work (ILAV_CAU) by operator 1 on the slip, as a feedback with its detail row and
+    ''' no time row.
+    ''' </summary>
+    Friend Sub StartWithoutTimeRow(annoBolla As Integer, numeroBolla As Integer)
+        Execute("INSERT INTO TDA_FEEDBACK (PROGRESSIVO, CAUSALE) VALUES (@p0, @p1)", 900, 1)
+        Execute("INSERT INTO TDA_DETTFEEDBACK_CONSUNTIVO (RIFPROGRESSIVO, DIPENDENTE, ANNOBOLLA, NUMEROBOLLA) VALUES (@p0, @p1, @p2, @p3)", 900, 1, annoBolla, numeroBolla)
+    End Sub
+
+    ''' <summary>The action, while the database refuses every time row, the last insert of a feedback.</summary>
+    Friend Sub RefusingTimeRows(action As Action)
+        Execute("ALTER TABLE TDA_DETTFEEDBACK_TEMPI ADD CONSTRAINT NO_TIME_ROWS CHECK (IDRIGA < 0)")
+        Try
+            action()
+        Finally
+            Execute("ALTER TABLE TDA_DETTFEEDBACK_TEMPI DROP CONSTRAINT NO_TIME_ROWS")
+        End Try
+    End Sub
+
     ''' <summary>The rows of a query, each as its values in column order.</summary>
     Friend Function Rows(sql As String, ParamArray values As Object()) As List(Of Object())
         Dim result As New List(Of Object())

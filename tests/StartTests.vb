@@ -52,12 +52,7 @@ Public Class StartTests
 
         ' When the last insert, the time row, is refused, no part of the start stays.
         Shop.Execute("DELETE FROM TDA_FEEDBACK")
-        Shop.Execute("ALTER TABLE TDA_DETTFEEDBACK_TEMPI ADD CONSTRAINT NO_TIME_ROWS CHECK (IDRIGA < 0)")
-        Try
-            Shop.Press(begin, Keys.F10)
-        Finally
-            Shop.Execute("ALTER TABLE TDA_DETTFEEDBACK_TEMPI DROP CONSTRAINT NO_TIME_ROWS")
-        End Try
+        Shop.RefusingTimeRows(Sub() Shop.Press(begin, Keys.F10))
         Assert.StartsWith("ERRORE NEL SALVATAGGIO: ", begin.lblMessages.Text)
         Assert.Empty(Shop.Rows("SELECT PROGRESSIVO FROM TDA_FEEDBACK"))
     End Sub

@@ -353,18 +353,18 @@ Friend Class MainForm
     End Sub
 
     Private Sub OnFinishJob()
-        Dim idOrder As Integer = 0
-        Dim idPhase As Integer = 0
+        Dim annoBolla As Integer = 0
+        Dim numeroBolla As Integer = 0
         Dim result As String
         Dim frm As frmEndJob
         If _timeout IsNot Nothing Then _timeout.ResetTimeout()
         Try
-            result = Globali.ValidaFineLavoro(idOrder, idPhase)
+            result = Globali.ValidaFineLavoro(annoBolla, numeroBolla)
             If result = "" Then
                 ' The timer is stopped only when the checks pass. If a check fails, the message is
                 ' shown and the idle timeout keeps running.
                 If _timeout IsNot Nothing Then _timeout.Stop()
-                frm = New frmEndJob(idOrder, idPhase)
+                frm = New frmEndJob(annoBolla, numeroBolla)
                 Helpers.CopyFormPosition(Me, frm)
                 FormHide()
                 frm.FormShow(String.Empty)

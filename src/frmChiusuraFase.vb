@@ -93,7 +93,7 @@ Partial Friend Class frmChiusuraFase
     ''' KeyPreview is set, so the form sees keys before the text box. F10, F11 and Enter are
     ''' consumed here; any other key reaches the text box.
     ''' </summary>
-    Private Sub frmEndJob_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmChiusuraFase_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
 
         e.Handled = True
         e.SuppressKeyPress = True
@@ -342,9 +342,9 @@ Partial Friend Class frmChiusuraFase
     ''' </summary>
     Private Sub CaricaDatiBolla(ByVal annoBolla As Integer, ByVal numeroBolla As Integer)
         Dim iClienteCommessa As String
-        Dim iDescrizSoggReale As String
+        Dim iDescrizioneOperazione As String
         Dim iDescrizioneCommessa As String
-        Dim iDescrizioneOperazioneReale As String
+        Dim iOperazione As String
 
         Dim iOrdine As String
         Dim iDescrizioneOrdine As String
@@ -378,13 +378,13 @@ Partial Friend Class frmChiusuraFase
             iUMOrdine = CStr(rd.Item("UMGESTIONE"))
             ' The quantity passes through Double before it becomes Decimal.
             iQtaOrdine = CDec(CDbl(rd.Item("QTAGESTIONE")))
-            iDescrizioneOperazioneReale = CStr(rd.Item("OPERAZIONE"))
-            iDescrizSoggReale = CStr(rd.Item("DSCOPERAZIONE"))
+            iOperazione = CStr(rd.Item("OPERAZIONE"))
+            iDescrizioneOperazione = CStr(rd.Item("DSCOPERAZIONE"))
             iClienteCommessa = CStr(rd.Item("RIFCOMMCLI"))
             iDescrizioneCommessa = CStr(rd.Item("DESCOMMCLI"))
 
             lblCommessa.Text = iClienteCommessa & " " & iDescrizioneCommessa
-            lblOperazione.Text = iDescrizioneOperazioneReale & " " & iDescrizSoggReale
+            lblOperazione.Text = iOperazione & " " & iDescrizioneOperazione
 
             ' The order reference on one line, then article, description, unit and quantity on the
             ' next.

@@ -121,12 +121,12 @@ ShowExit:
         Dim cn As SqlConnection = Nothing
         Dim cmd As SqlCommand = Nothing
         Dim tx As SqlTransaction = Nothing
-        Dim conta As Integer = 0
-        Dim esito As Integer = 0
+        Dim annoBolla As Integer = 0
+        Dim numeroBolla As Integer = 0
 
 
         'Inizio controllo sui dati rilevati
-        Dim testoControllo As String = Globali.ValidaFineLavoro(conta, esito)
+        Dim testoControllo As String = Globali.ValidaFineLavoro(annoBolla, numeroBolla)
 
         ' Any text from ValidaFineLavoro blocks the save and is shown as the message.
         If testoControllo <> "" Then
@@ -380,7 +380,7 @@ ShowExit:
             cn.Close()
             Exit Sub
         Else
-            Dim rstOperazFase As Boolean = True
+            Dim causaleTrovata As Boolean = True
             Dim sqlCaus As String = "SELECT * FROM GARROTIX_TABCAUSALILAV WHERE Codice=@Codice"
             cmd = New SqlCommand(sqlCaus, cn)
             ' MaxLength 3 on the box keeps the code within SmallInt range.
@@ -400,10 +400,10 @@ ShowExit:
                 Me.btnOK.Enabled = False
                 Me.lblDesCausale.Text = ""
                 Me.txtCausale.SelectAll()
-                rstOperazFase = False
+                causaleTrovata = False
             End If
             dr.Close()
-            If rstOperazFase Then
+            If causaleTrovata Then
                 'Faccio il controllo delle causali ammesse per la fase
                 Dim elencoVal As String
                 Dim sqlCausOper As String = "SELECT Valore FROM ANACAROPERAZIONI WHERE Operazione=@Operazione AND NrRiga=@NrRiga"

@@ -219,10 +219,9 @@ Friend Class MainForm
 
     Private Sub OnActivateApplication()
         For Each wf As WorkerForm In WorkerFormsCache.Forms
-            Dim frm As Form = wf
-            If frm IsNot Nothing Then
-                If frm.Visible Then
-                    frm.Activate()
+            If wf IsNot Nothing Then
+                If wf.Visible Then
+                    wf.Activate()
                 End If
             End If
         Next

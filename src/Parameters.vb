@@ -217,9 +217,7 @@ Friend Class Parameters
     Friend Shared ReadOnly Property ParametersCount(ByVal groupName As String) As Integer
         Get
             If _parameterGroups.ContainsKey(groupName) Then
-                Dim dic As Dictionary(Of String, Parameter) = _parameterGroups(groupName)
-
-                Return dic.Count
+                Return _parameterGroups(groupName).Count
             Else
                 Return 0
             End If

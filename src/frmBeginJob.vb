@@ -338,11 +338,8 @@ Partial Friend Class frmBeginJob
                 Dim query As String = "SELECT * FROM GARROTIX_VISTABOLLELAVORAZIONE WHERE ANNOBOLLA=@ANNOBOLLA AND NUMEROBOLLA=@NUMEROBOLLA"
 
                 cmd = New SqlClient.SqlCommand(query, conn)
-                Dim parAnnoBolla As SqlParameter = cmd.Parameters.Add("@ANNOBOLLA", SqlDbType.SmallInt, 2, "ANNOBOLLA")
-                parAnnoBolla.Value = anno
-
-                Dim parNumeroBolla As SqlParameter = cmd.Parameters.Add("@NUMEROBOLLA", SqlDbType.Int, 4, "NUMEROBOLLA")
-                parNumeroBolla.Value = nr
+                cmd.Parameters.Add("@ANNOBOLLA", SqlDbType.SmallInt, 2, "ANNOBOLLA").Value = anno
+                cmd.Parameters.Add("@NUMEROBOLLA", SqlDbType.Int, 4, "NUMEROBOLLA").Value = nr
 
                 reader = cmd.ExecuteReader()
                 If reader.Read() Then

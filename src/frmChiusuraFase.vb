@@ -7,11 +7,6 @@ Partial Friend Class frmChiusuraFase
 
 #Region " Data members "
 
-    ''' <summary>
-    ''' Assigned only by SetBollaCorrente, when the view returns a row for the ticket.
-    ''' </summary>
-    Private _bollaGenerica As BollaGenerica
-
     Private _operators As Integer
 
     ''' <summary>
@@ -338,7 +333,7 @@ Partial Friend Class frmChiusuraFase
 
     ''' <summary>
     ''' Reads the ticket's row from the view and fills the job, operation and order labels. If no
-    ''' row is found, the labels and _bollaGenerica keep their previous values.
+    ''' row is found, the labels keep their previous values.
     ''' </summary>
     Private Sub CaricaDatiBolla(ByVal annoBolla As Integer, ByVal numeroBolla As Integer)
         Dim iClienteCommessa As String
@@ -390,9 +385,6 @@ Partial Friend Class frmChiusuraFase
             ' next.
             lblOrdProd.Text = iOrdine & vbCrLf & iArticoloOrdine & " " & iDescrizioneOrdine & "    " & iUMOrdine & " " & iQtaOrdine
 
-            SetBollaCorrente(annoBolla, numeroBolla)
-
-
             rd.Close()
 
         End If
@@ -411,14 +403,6 @@ Partial Friend Class frmChiusuraFase
         End If
 
         rd = Nothing
-    End Sub
-    Private Sub SetBollaCorrente(ByVal annoBolla As Integer, ByVal numeroBolla As Integer)
-        ' A new instance each time, so the previous ticket's object is never modified.
-        _bollaGenerica = New BollaGenerica()
-
-        _bollaGenerica.AnnoBolla = annoBolla
-
-        _bollaGenerica.NumeroBolla = numeroBolla
     End Sub
     Public Sub New()
 

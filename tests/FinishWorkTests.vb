@@ -30,10 +30,7 @@ Public Class FinishWorkTests
         ' A start of work on slip 2026.999, which the view no longer lists.
         Shop.StartWithoutTimeRow(2026, 999)
         Dim main As MainForm = Shop.SignIn("1001")
-        Shop.Press(main, Keys.F7)
-        Dim finish As frmEndJob = Shop.Shown(Of frmEndJob)()
-        Shop.Enter(finish, finish.txtCausale, "20")
-        Shop.Press(finish, Keys.F10)
+        Shop.FinishWork(main, "20")
         Assert.Equal({"2 1 2026.999"}, Shop.Registrations())
     End Sub
 

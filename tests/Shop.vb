@@ -53,6 +53,14 @@ Friend Module Shop
         Press(begin, Keys.F10)
     End Sub
 
+    ''' <summary>F7, the reason entered, F10: the operator ends the open work.</summary>
+    Friend Sub FinishWork(main As MainForm, reason As String)
+        Press(main, Keys.F7)
+        Dim finish As frmEndJob = Shown(Of frmEndJob)()
+        Enter(finish, finish.txtCausale, reason)
+        Press(finish, Keys.F10)
+    End Sub
+
     ''' <summary>F8, the slip scanned, F10: the operator closes its phase.</summary>
     Friend Sub ClosePhase(main As MainForm, slip As String)
         Press(main, Keys.F8)
